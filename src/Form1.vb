@@ -63,12 +63,13 @@ Public Class Form1
     Private Sub SharedClass2Module(ByRef sVBNetOutputCode As String)
         Dim MC As MatchCollection
 
-        ' The matches are found once, on the text before any edits, so the stored indexes depend
-        ' on edits not changing the text length.
+        ' The matches are found once, on the text before any edits; iShift is how far the edits
+        ' so far have moved the text after them.
         MC = Regex.Matches(sVBNetOutputCode, "^\s*(?:(?:(?:Public |Private |Friend |Protected Friend )?(?'ClassStart'(?:Shared )?Class\b))|(?:End (?'ClassEnd'Class\b)))", RegexOptions.IgnoreCase Or RegexOptions.Multiline Or RegexOptions.Singleline)
 
         If Not MC Is Nothing Then
             Dim iLevel As Integer = 0
+            Dim iShift As Integer = 0
             Dim ClassStartGroup As Group
             Dim ClassEndGroup As Group
             For Each m As Match In MC
@@ -81,13 +82,14 @@ Public Class Form1
                         iLevel = 1
                         ' "Shared Class" is 12 characters and "Module" is 6, so 6 spaces of
                         ' padding keep the length the same and later match indexes still line up.
-                        sVBNetOutputCode = sVBNetOutputCode.Substring(0, ClassStartGroup.Index) & Space(Len("Shared Class") - Len("Module")) & "Module" & sVBNetOutputCode.Substring(ClassStartGroup.Index + ClassStartGroup.Length)
+                        sVBNetOutputCode = sVBNetOutputCode.Substring(0, ClassStartGroup.Index + iShift) & Space(Len("Shared Class") - Len("Module")) & "Module" & sVBNetOutputCode.Substring(ClassStartGroup.Index + iShift + ClassStartGroup.Length)
                     ElseIf iLevel > 0 Then
                         iLevel += 1
                     End If
                 ElseIf Not ClassEndGroup Is Nothing AndAlso Not String.IsNullOrEmpty(ClassEndGroup.Value) Then
                     If iLevel = 1 Then
-                        sVBNetOutputCode = sVBNetOutputCode.Substring(0, ClassEndGroup.Index) & "Module" & sVBNetOutputCode.Substring(ClassEndGroup.Index + ClassEndGroup.Length)
+                        sVBNetOutputCode = sVBNetOutputCode.Substring(0, ClassEndGroup.Index + iShift) & "Module" & sVBNetOutputCode.Substring(ClassEndGroup.Index + iShift + ClassEndGroup.Length)
+                        iShift += Len("Module") - Len("Class")
                     ElseIf iLevel > 1 Then
                         iLevel -= 1
                     End If
@@ -213,15 +215,13 @@ Public Class Form1
 
         Dim i As Integer
         Try
-            sfolder = sfolder.ToLower
-
-            ' Build output and .svn folders are skipped. Like already ignores case under Option
-            ' Compare Text.
-            If sfolder Like "*\bin" Then Exit Sub
-            If sfolder Like "*\obj" Then Exit Sub
-            If sfolder Like "*\debug" Then Exit Sub
-            If sfolder Like "*\release" Then Exit Sub
-            If sfolder Like "*\.svn" Then Exit Sub
+            ' Build output and .svn folders are skipped, after a \ or a / separator. Like ignores
+            ' case under Option Compare Text.
+            If sfolder Like "*[\/]bin" Then Exit Sub
+            If sfolder Like "*[\/]obj" Then Exit Sub
+            If sfolder Like "*[\/]debug" Then Exit Sub
+            If sfolder Like "*[\/]release" Then Exit Sub
+            If sfolder Like "*[\/].svn" Then Exit Sub
 
             txtVB.AppendText("'       Manage Folder: " & sfolder & vbCrLf & vbCrLf)
 
@@ -321,6 +321,11 @@ Public Class Form1
     Private Sub txtCSFiles_TextChanged(sender As Object, e As EventArgs) Handles txtCSFiles.TextChanged
         ' By default, output goes into the input folder.
         Me.txtOutputDirectory.Text = txtCSFiles.Text
+    End Sub
+
+    ''' <summary>Shows the exception's message to the user.</summary>
+    Private Sub ErrMsg(ByVal ex As Exception)
+        MsgBox(ex.Message, MsgBoxStyle.Critical)
     End Sub
 
     Private Sub btnConvertCode_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles btnConvertCode.Click
