@@ -54,7 +54,8 @@ Public Class Form1
 
         Catch ex As Exception
             ErrMsg(ex)
-            ' On failure the callers get Nothing, and they write or append that as the result.
+            ' On failure the callers get Nothing: ConvertFile then writes no file, and the others
+            ' show an empty result.
             Return Nothing
         End Try
 
@@ -96,12 +97,15 @@ Public Class Form1
                 End If
             Next
         End If
-        ' Shared with no word before it becomes Public. For example, "    Shared Sub X" becomes "
-        ' Public Sub X".
-        sVBNetOutputCode = Regex.Replace(sVBNetOutputCode, "(?<!\w )Shared\b", "Public", RegexOptions.IgnoreCase)
+        ' Only Shared inside a module is rewritten: after a Module line, with no End Module line
+        ' between them. Classes that stay classes keep their Shared members.
+        Dim sInModule As String = "(?<=^[ \t]*(?!End )(?:\w+ +)*Module\b(?:(?!^[ \t]*End Module\b).)*)"
+        ' The word Shared with no word before it becomes Public. For example, "    Shared Sub X"
+        ' becomes "    Public Sub X".
+        sVBNetOutputCode = Regex.Replace(sVBNetOutputCode, "(?<!\w )\bShared\b" & sInModule, "Public", RegexOptions.IgnoreCase Or RegexOptions.Multiline Or RegexOptions.Singleline)
         ' Shared that follows another modifier is removed. For example, "Public Shared Sub X"
         ' becomes "Public  Sub X".
-        sVBNetOutputCode = Regex.Replace(sVBNetOutputCode, "(?<=\w )Shared\b", "", RegexOptions.IgnoreCase)
+        sVBNetOutputCode = Regex.Replace(sVBNetOutputCode, "(?<=\w )Shared\b" & sInModule, "", RegexOptions.IgnoreCase Or RegexOptions.Multiline Or RegexOptions.Singleline)
     End Sub
 
     Private Function ConvertFile(ByVal sFile As String) As String
@@ -113,9 +117,12 @@ Public Class Form1
             If String.IsNullOrEmpty(Me.txtOutputDirectory.Text) Then
                 Me.txtOutputDirectory.Text = Path.GetDirectoryName(sFile)
             End If
+            ' A folder run points the output at subfolders that may not exist yet.
+            Directory.CreateDirectory(Me.txtOutputDirectory.Text)
 
             Dim sVB As String = ConvertCodes(sContent, sError)
-            If Me.OverWrite.Checked OrElse Dir(Me.txtOutputDirectory.Text, vbDirectory) <> "" Then
+            ' A failed conversion (Nothing) writes no file, so a later run tries it again.
+            If Not sVB Is Nothing AndAlso (Me.OverWrite.Checked OrElse Dir(Me.txtOutputDirectory.Text, vbDirectory) <> "") Then
                 ' Option Compare Text makes this Replace ignore case, and it changes every ".cs"
                 ' in the name.
                 Dim sVBFile As String = Me.txtOutputDirectory.Text & "\" & Replace(Path.GetFileName(sFile), ".cs", ".vb")
@@ -232,11 +239,15 @@ Public Class Form1
 
             sDirs = Directory.GetDirectories(sfolder)
 
-            ' UBound of an empty array is -1, so a folder with no subfolders skips the loop.
+            ' Each subfolder's output goes into the subfolder of the same name in this folder's
+            ' output, which is set back after the loop. UBound of an empty array is -1, so a
+            ' folder with no subfolders skips the loop.
+            Dim sOutputDirectory As String = txtOutputDirectory.Text
             For i = 0 To UBound(sDirs)
-                txtOutputDirectory.Text = sDirs(i)
+                txtOutputDirectory.Text = Path.Combine(sOutputDirectory, Path.GetFileName(sDirs(i)))
                 ConvertFolder(sDirs(i))
             Next
+            txtOutputDirectory.Text = sOutputDirectory
         Catch ex As Exception
             ErrMsg(ex)
         End Try
@@ -297,6 +308,7 @@ Public Class Form1
                             If Me.OverWrite.Checked OrElse Not File.Exists(sOutputFile) Then
                                 sOutputContent = Replace(sOutputContent, "{FAE04EC0-301F-11D3-BF4B-00C04F79EFBC}", "{F184B08F-C81C-45F6-A57F-5ABD9991F28F}")
 
+                                Directory.CreateDirectory(txtOutputDirectory.Text)
                                 File.WriteAllText(sOutputFile, sOutputContent)
                                 txtVB.AppendText("File: " & files(i) & vbCrLf & vbCrLf)
                             End If
@@ -305,6 +317,7 @@ Public Class Form1
                         ' For example, "App.csproj" is written as "App.vbproj".
                         sOutputFile = txtOutputDirectory.Text & "\" & Replace(Path.GetFileName(files(i)), ".cs", ".vb")
                         If Me.OverWrite.Checked OrElse Not File.Exists(sOutputFile) Then
+                            Directory.CreateDirectory(txtOutputDirectory.Text)
                             File.WriteAllText(sOutputFile, sOutputContent)
                             txtVB.AppendText("File: " & files(i) & vbCrLf & vbCrLf)
                         End If

@@ -55,9 +55,9 @@ Public Class Form1Tests
 
     <Fact>
     Public Sub ConvertCodeTurnsEachSharedClassIntoAModule()
-        Dim vb = ConvertCode("namespace N { public static class A { public static int Twice(int n) { return n * 2; } } public static class B { public static void Y() { } } }")
+        Dim vb = ConvertCode("namespace N { public static class A { public static int Twice(int n) { return n * 2; } } public static class B { public static void Y() { } } public class C { public static int Z; } }")
         Assert.Equal(Lines("", "Namespace N", "    Public       Module A", "        Public  Function Twice(ByVal n As Integer) As Integer", "            Return n * 2", "        End Function", "    End Module",
-                           "    Public       Module B", "        Public  Sub Y()", "        End Sub", "    End Module", "End Namespace"), vb)
+                           "    Public       Module B", "        Public  Sub Y()", "        End Sub", "    End Module", "    Public Class C", "        Public Shared Z As Integer", "    End Class", "End Namespace"), vb)
     End Sub
 
     <Fact>
@@ -104,10 +104,13 @@ Public Class Form1Tests
         Assert.Equal("' kept", File.ReadAllText(Path.Combine(folder, "Kept.vb")))
         Assert.EndsWith("Done", Find("txtVB").Text)
 
-        ' The folder loop leaves the output folder at the last subfolder, so it is chosen again.
-        Find("txtOutputDirectory").Text = folder
         CType(Find("OverWrite"), CheckBox).Checked = True
         Click("Button1")
         Assert.Contains("Class Kept", File.ReadAllText(Path.Combine(folder, "Kept.vb")))
+
+        ' A chosen output folder takes the tree's copy; bin is skipped, so it is not walked.
+        Find("txtOutputDirectory").Text = Path.Combine(folder, "bin")
+        Click("Button1")
+        Assert.Contains("Class Helper", File.ReadAllText(Path.Combine(folder, "bin", "Sub", "Helper.vb")))
     End Sub
 End Class
