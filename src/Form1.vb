@@ -26,8 +26,6 @@ Public Class Form1
 
             cu = p.CompilationUnit
 
-            cu = p.CompilationUnit
-
             'Create the .NET code
             Dim net As New VBNetOutputVisitor
 
