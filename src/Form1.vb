@@ -163,7 +163,7 @@ Public Class Form1
 
     End Sub
 
-    Private Sub cmdLoadCSFile_Click(sender As System.Object, e As System.EventArgs) Handles cmdCSFiles.Click
+    Private Sub cmdCSFiles_Click(sender As System.Object, e As System.EventArgs) Handles cmdCSFiles.Click
         Try
             Dim result As DialogResult = Me.folderBrowserDialog.ShowDialog(Me)
             If result = Windows.Forms.DialogResult.OK Then
@@ -186,7 +186,7 @@ Public Class Form1
         End Try
     End Sub
 
-    Private Sub Button2_Click(sender As System.Object, e As System.EventArgs) Handles cmdCSFile.Click
+    Private Sub cmdCSFile_Click(sender As System.Object, e As System.EventArgs) Handles cmdCSFile.Click
         Dim result As DialogResult
 
         Try
